@@ -113,7 +113,7 @@ Public Class Readers
     Dim path As String
     Dim processID As IntPtr
     Dim fileName As String
-    Dim extantion As String
+    Dim extension As String
     Dim automatic As Boolean
     ''' <summary>
     ''' Elapsed fires on a thread-pool thread unless SynchronizingObject is set, so handlers that
@@ -156,7 +156,7 @@ Public Class Readers
         tbSpeed_Scroll(sender, e)
         tbPitch_Scroll(sender, e)
         lbVoice.SelectedIndex = Math.Max(0, lbVoice.FindStringExact(reader))
-        extantion = ".wav"
+        extension = ".wav"
         iconRead = NotifyIcon1.Icon
         iconStop = CType(New Resources.ResourceManager(GetType(Readers)).GetObject("iconStop"), Icon)
         NotifyIcon1.Visible = True
@@ -388,7 +388,7 @@ Public Class Readers
         If result <> DialogResult.OK Then Return
         miStop_Click(sender, e)
         fileName = sfdDoc.FileName
-        If IO.Path.GetExtension(fileName) = "" Then fileName &= extantion
+        If IO.Path.GetExtension(fileName) = "" Then fileName &= extension
         If FindText() Then RecordTo(fileName) : EndReading()
     End Sub
 
@@ -416,7 +416,7 @@ Public Class Readers
             Document = WordApp.Documents.Open(path)
             rngSpeak = Document.Content
             processName = "WINWORD"
-            fileName = IO.Path.ChangeExtension(path, extantion)
+            fileName = IO.Path.ChangeExtension(path, extension)
             RecordTo(fileName)
             Document.Close()
         Next
